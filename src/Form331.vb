@@ -1,0 +1,89 @@
+Imports Microsoft.Win32
+Public Class Form331
+    Dim reg_31 As RegistryKey
+    ''' <summary>
+    ''' Restores the hidden-drive count from the settings file; g9 stays "0" when the file is
+    ''' absent.
+    ''' </summary>
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        g9 = RS("Глобальные настройки", "Количество заблокированных локальных дисков", g9)
+        Timer1.Start()
+        For Each Drivski As String In Environment.GetLogicalDrives
+            Dim Dd As New IO.DriveInfo(Drivski)
+            If Dd.DriveType = IO.DriveType.Removable Or Dd.DriveType = IO.DriveType.Fixed Then
+                ' Items.Add returns the new item's index, so g10 ends as the last index, one less
+                ' than the count: C:\ and D:\ give 1.
+                g10 = comboBox1.Items.Add(Drivski)
+            End If
+        Next Drivski
+        WS("Глобальные настройки", g10, "Количество доступных локальных дисков")
+        ' At least one fixed or removable drive must be listed, or index 0 does not exist.
+        comboBox1.SelectedIndex = 0
+        comboBox1.Text = comboBox1.SelectedItem.ToString
+    End Sub
+    Private Sub b1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b1.Click
+        ' GetPathRoot gives a form such as "C:\", the same form as the list items, so the system
+        ' drive is refused below.
+        OsD_31 = System.IO.Path.GetPathRoot(Environment.SystemDirectory)
+        If comboBox1.Text.Length > 0 Then
+            If OsD_31 <> comboBox1.Text Then
+                Drive_31 = D_31(comboBox1.Text)
+                ' The policies key must already exist; OpenSubKey does not create it and returns
+                ' Nothing.
+                reg_31 = Registry.CurrentUser.OpenSubKey(R_31, True)
+                ' The stored mask covers only this drive and replaces any earlier value.
+                reg_31.SetValue("NoViewOnDrive", Drive_31, Microsoft.Win32.RegistryValueKind.DWord)
+                WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован")
+                ' g9 is a string; "2" + 1 converts to the number 3 and back.
+                g9 = g9 + 1
+                WS("Глобальные настройки", g9, "Количество заблокированных локальных дисков")
+                MessageBox.Show("Локальный диск успешно заблокирован")
+                ' Ending explorer lets the changed policy take effect when the shell starts again.
+                For Each proc As Process In Process.GetProcessesByName("explorer")
+                    proc.Kill()
+                Next
+            Else
+                MessageBox.Show("Не может быть заблокированным (содержит операционную систему)", "Master Car")
+            End If
+
+        Else
+            MessageBox.Show("Выберите локальный диск для блокировки")
+        End If
+
+    End Sub
+
+    Private Sub b2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b2.Click
+        If g9 = "0" Then
+            MessageBox.Show("Выбранный локальный диск не заблокирован")
+        Else
+            ' With no saved entry RS returns its default, the current text, so this check passes.
+            If comboBox1.Text = RS("Глобальные настройки", "Локальный диск успешно заблокирован", comboBox1.Text) Then
+                reg_31 = Registry.CurrentUser.OpenSubKey(R_31, True)
+                ' DeleteValue throws when the value is missing; this checks only that the key
+                ' holds some value.
+                If reg_31.ValueCount <> 0 Then
+                    reg_31.DeleteValue("NoViewOnDrive")
+                    MessageBox.Show("Локальный диск успешно разблокирован")
+                    WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован разблокирован")
+                    g9 = g9 - 1
+                    WS("Глобальные настройки", g9, "Количество заблокированных локальных дисков")
+
+                    For Each proc As Process In Process.GetProcessesByName("explorer")
+                        proc.Kill()
+                    Next
+                End If
+            Else
+                MessageBox.Show("Выбранный локальный диск не заблокирован")
+            End If
+        End If
+    End Sub
+
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        ' Refreshes on every tick, since g9 changes in the click handlers.
+        Label4.Text = "Количество заблокированных локальных дисков: " & g9
+    End Sub
+
+    Private Sub Х_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Х.Click
+        Me.Close()
+    End Sub
+End Class
