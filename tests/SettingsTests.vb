@@ -1,0 +1,31 @@
+Imports WindowsApplication1
+Imports Xunit
+
+Public Class SettingsTests
+    Private Const Section As String = "Глобальные настройки"
+
+    <Fact>
+    Public Sub RS_ReadsWhatWSWroteAndTheDefaultWithoutAFile()
+        IO.File.Delete(FileN)
+        Assert.Equal("0", RS(Section, "Количество заблокированных локальных дисков", "0"))
+
+        WS(Section, "D:\", "Локальный диск успешно заблокирован")
+        WS(Section, "1", "Количество заблокированных локальных дисков")
+        Assert.Equal("D:\", RS(Section, "Локальный диск успешно заблокирован", "нет"))
+        Assert.Equal("1", RS(Section, "Количество заблокированных локальных дисков", "0"))
+
+        WS(Section, "E:\", "Локальный диск успешно заблокирован")
+        Assert.Equal("E:\", RS(Section, "Локальный диск успешно заблокирован", "нет"))
+        Assert.Equal("1", RS(Section, "Количество заблокированных локальных дисков", "0"))
+        Assert.Equal("нет", RS(Section, "Локальный диск", "нет"))
+        Assert.Equal("нет", RS("Другой раздел", "Локальный диск успешно заблокирован", "нет"))
+    End Sub
+
+    <Fact>
+    Public Sub D_31_GivesTheDrivesBitAndKeepsThePreviousResultForOtherText()
+        Assert.Equal(1, D_31("A:\"))
+        Assert.Equal(33554432, D_31("Z:\"))
+        Assert.Equal(8, D_31("D:\"))
+        Assert.Equal(8, D_31("/"))
+    End Sub
+End Class
