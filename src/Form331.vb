@@ -11,9 +11,9 @@ Public Class Form331
         For Each Drivski As String In Environment.GetLogicalDrives
             Dim Dd As New IO.DriveInfo(Drivski)
             If Dd.DriveType = IO.DriveType.Removable Or Dd.DriveType = IO.DriveType.Fixed Then
-                ' Items.Add returns the new item's index, so g10 ends as the last index, one less
-                ' than the count: C:\ and D:\ give 1.
-                g10 = comboBox1.Items.Add(Drivski)
+                ' Items.Add returns the new item's index, so one more than it is the count so far:
+                ' C:\ and D:\ give 2.
+                g10 = comboBox1.Items.Add(Drivski) + 1
             End If
         Next Drivski
         WS("Глобальные настройки", g10, "Количество доступных локальных дисков")
