@@ -28,11 +28,10 @@ Public Class Form331
         If comboBox1.Text.Length > 0 Then
             If OsD_31 <> comboBox1.Text Then
                 Drive_31 = D_31(comboBox1.Text)
-                ' The policies key must already exist; OpenSubKey does not create it and returns
-                ' Nothing.
-                reg_31 = Registry.CurrentUser.OpenSubKey(R_31, True)
-                ' The stored mask covers only this drive and replaces any earlier value.
-                reg_31.SetValue("NoViewOnDrive", Drive_31, Microsoft.Win32.RegistryValueKind.DWord)
+                ' CreateSubKey opens the policies key for writing, and creates it where it is missing.
+                reg_31 = Registry.CurrentUser.CreateSubKey(R_31)
+                ' The drive's bit is added to the stored mask, so drives hidden before stay hidden.
+                reg_31.SetValue("NoViewOnDrive", reg_31.GetValue("NoViewOnDrive", 0) Or Drive_31, Microsoft.Win32.RegistryValueKind.DWord)
                 WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован")
                 ' g9 is a string; "2" + 1 converts to the number 3 and back.
                 g9 = g9 + 1
@@ -58,11 +57,11 @@ Public Class Form331
         Else
             ' With no saved entry RS returns its default, the current text, so this check passes.
             If comboBox1.Text = RS("Глобальные настройки", "Локальный диск успешно заблокирован", comboBox1.Text) Then
-                reg_31 = Registry.CurrentUser.OpenSubKey(R_31, True)
-                ' DeleteValue throws when the value is missing; this checks only that the key
-                ' holds some value.
-                If reg_31.ValueCount <> 0 Then
-                    reg_31.DeleteValue("NoViewOnDrive")
+                reg_31 = Registry.CurrentUser.CreateSubKey(R_31)
+                ' Only this drive's bit leaves the mask; the value goes with the last bit.
+                If reg_31.GetValue("NoViewOnDrive") IsNot Nothing Then
+                    Dim Mask As Integer = reg_31.GetValue("NoViewOnDrive") And Not D_31(comboBox1.Text)
+                    If Mask = 0 Then reg_31.DeleteValue("NoViewOnDrive") Else reg_31.SetValue("NoViewOnDrive", Mask, Microsoft.Win32.RegistryValueKind.DWord)
                     MessageBox.Show("Локальный диск успешно разблокирован")
                     WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован разблокирован")
                     g9 = g9 - 1

@@ -24,13 +24,19 @@ Public Class Form331Tests
         Return form.Controls.Find(name, True)(0)
     End Function
 
+    ''' <summary>A new policies key that hides the drives of the mask.</summary>
+    Private Shared Function Hide(ByVal mask As Integer) As RegistryKey
+        Registry.CurrentUser.DeleteSubKeyTree(R_31, False)
+        Dim policies As RegistryKey = Registry.CurrentUser.CreateSubKey(R_31)
+        If mask <> 0 Then policies.SetValue("NoViewOnDrive", mask, RegistryValueKind.DWord)
+        Return policies
+    End Function
+
     ''' <summary>
-    ''' With the policy hiding D:\ and the settings naming D:\ as the locked drive, types D:\ into
-    ''' the list and presses Разблокировать, closing the message box that follows.
+    ''' With the settings naming D:\ as the locked drive, types D:\ into the list and presses
+    ''' Разблокировать, closing the message box that follows.
     ''' </summary>
     Private Shared Function UnlockD(ByVal locked As String) As RegistryKey
-        Dim policies As RegistryKey = Registry.CurrentUser.CreateSubKey(R_31)
-        policies.SetValue("NoViewOnDrive", 8, RegistryValueKind.DWord)
         Dim form As Form331 = Shown(locked)
         WS(Section, "D:\", "Локальный диск успешно заблокирован")
         Find(form, "comboBox1").Text = "D:\"
@@ -44,7 +50,7 @@ Public Class Form331Tests
         CType(Find(form, "b2"), Button).PerformClick()
         closer.Dispose()
         form.Close()
-        Return policies
+        Return Registry.CurrentUser.OpenSubKey(R_31)
     End Function
 
     <Fact>
@@ -79,7 +85,12 @@ Public Class Form331Tests
     End Sub
 
     <Fact>
-    Public Sub Unlock_RemovesThePolicyAndRecordsTheDrive()
+    Public Sub Unlock_ClearsTheDrivesBitAndRemovesThePolicyWithTheLast()
+        Hide(8 Or 16)
+        Assert.Equal(16, UnlockD("2").GetValue("NoViewOnDrive"))
+        Assert.Equal("1", RS(Section, LockedCount, ""))
+
+        Hide(8)
         Assert.Null(UnlockD("1").GetValue("NoViewOnDrive"))
         Assert.Equal("D:\", RS(Section, "Локальный диск успешно заблокирован разблокирован", ""))
         Assert.Equal("0", RS(Section, LockedCount, ""))
@@ -87,10 +98,20 @@ Public Class Form331Tests
 
     <Fact>
     Public Sub Unlock_WithNoDriveLockedChangesNothing()
-        Dim policies As RegistryKey = UnlockD("0")
-        Assert.Equal(8, policies.GetValue("NoViewOnDrive"))
+        Hide(8)
+        Assert.Equal(8, UnlockD("0").GetValue("NoViewOnDrive"))
         Assert.Equal("нет", RS(Section, "Локальный диск успешно заблокирован разблокирован", "нет"))
         Assert.Equal("0", RS(Section, LockedCount, ""))
-        policies.DeleteValue("NoViewOnDrive")
+    End Sub
+
+    <Fact>
+    Public Sub Unlock_WithoutThePolicyKeyOrValueChangesNothing()
+        Registry.CurrentUser.DeleteSubKeyTree(R_31, False)
+        UnlockD("1")
+        Assert.Equal("1", RS(Section, LockedCount, ""))
+
+        Hide(0).SetValue("NoDriveTypeAutoRun", 145, RegistryValueKind.DWord)
+        Assert.Equal(145, UnlockD("1").GetValue("NoDriveTypeAutoRun"))
+        Assert.Equal("1", RS(Section, LockedCount, ""))
     End Sub
 End Class
