@@ -23,15 +23,16 @@ Public Class Form331
     End Sub
     Private Sub b1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b1.Click
         ' GetPathRoot gives a form such as "C:\", the same form as the list items, so the system
-        ' drive is refused below.
+        ' drive is refused below, whatever the case of the letter typed.
         OsD_31 = System.IO.Path.GetPathRoot(Environment.SystemDirectory)
         If comboBox1.Text.Length > 0 Then
-            If OsD_31 <> comboBox1.Text Then
+            If OsD_31 <> comboBox1.Text.ToUpper Then
                 Drive_31 = D_31(comboBox1.Text)
                 ' CreateSubKey opens the policies key for writing, and creates it where it is missing.
                 reg_31 = Registry.CurrentUser.CreateSubKey(R_31)
                 ' The drive's bit is added to the stored mask, so drives hidden before stay hidden.
                 reg_31.SetValue("NoViewOnDrive", reg_31.GetValue("NoViewOnDrive", 0) Or Drive_31, Microsoft.Win32.RegistryValueKind.DWord)
+                reg_31.Close()
                 WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован")
                 ' g9 is a string; "2" + 1 converts to the number 3 and back.
                 g9 = g9 + 1
@@ -55,8 +56,8 @@ Public Class Form331
         If g9 = "0" Then
             MessageBox.Show("Выбранный локальный диск не заблокирован")
         Else
-            ' With no saved entry RS returns its default, the current text, so this check passes.
-            If comboBox1.Text = RS("Глобальные настройки", "Локальный диск успешно заблокирован", comboBox1.Text) Then
+            ' With no saved entry RS returns its empty default, which no drive matches.
+            If comboBox1.Text = RS("Глобальные настройки", "Локальный диск успешно заблокирован", "") Then
                 reg_31 = Registry.CurrentUser.CreateSubKey(R_31)
                 ' Only this drive's bit leaves the mask; the value goes with the last bit.
                 If reg_31.GetValue("NoViewOnDrive") IsNot Nothing Then
@@ -64,6 +65,7 @@ Public Class Form331
                     If Mask = 0 Then reg_31.DeleteValue("NoViewOnDrive") Else reg_31.SetValue("NoViewOnDrive", Mask, Microsoft.Win32.RegistryValueKind.DWord)
                     MessageBox.Show("Локальный диск успешно разблокирован")
                     WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован разблокирован")
+                    WS("Глобальные настройки", "", "Локальный диск успешно заблокирован")
                     g9 = g9 - 1
                     WS("Глобальные настройки", g9, "Количество заблокированных локальных дисков")
 
@@ -71,6 +73,7 @@ Public Class Form331
                         proc.Kill()
                     Next
                 End If
+                reg_31.Close()
             Else
                 MessageBox.Show("Выбранный локальный диск не заблокирован")
             End If

@@ -38,11 +38,11 @@ Module Module1
     Public L_31 As Integer
 
     ''' <summary>
-    ''' Maps "X:\" to its bit in the policy mask: the letter n places after A gives 2^n, so A = 1, D
-    ''' = 2^3 = 8, Z = 2^25 = 33554432.
+    ''' Maps "X:\" or "x:\" to its bit in the policy mask: the letter n places after A gives 2^n, so
+    ''' A = 1, D = 2^3 = 8, Z = 2^25 = 33554432.
     ''' </summary>
     Public Function D_31(ByVal D_311 As String) As Integer
-        Select Case D_311
+        Select Case D_311.ToUpper
             Case "A:\"
                 L_31 = 1
             Case "B:\"
@@ -95,9 +95,10 @@ Module Module1
                 L_31 = 16777216
             Case "Z:\"
                 L_31 = 33554432
+            Case Else
+                L_31 = 0
         End Select
-        ' Any other text leaves L_31 unchanged, so the previous result is returned; 0 before any
-        ' match.
+        ' Any other text gives 0, the mask of no drive.
         Return L_31
     End Function
 End Module

@@ -22,10 +22,10 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub D_31_GivesTheDrivesBitAndKeepsThePreviousResultForOtherText()
+    Public Sub D_31_GivesTheDrivesBitAndNoneForOtherText()
         Assert.Equal(1, D_31("A:\"))
         Assert.Equal(33554432, D_31("Z:\"))
         Assert.Equal(8, D_31("D:\"))
-        Assert.Equal(8, D_31("/"))
+        Assert.Equal(0, D_31("/"))
     End Sub
 End Class
