@@ -2,21 +2,21 @@ Imports Microsoft.Win32
 Public Class Form331
     Dim reg_31 As RegistryKey
     ''' <summary>
-    ''' Restores the hidden-drive count from the settings file; g9 stays "0" when the file is
-    ''' absent.
+    ''' Restores the hidden-drive count from the settings file; LockedDriveCount stays "0" when the
+    ''' file is absent.
     ''' </summary>
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        g9 = RS("Глобальные настройки", "Количество заблокированных локальных дисков", g9)
+        LockedDriveCount = RS("Глобальные настройки", "Количество заблокированных локальных дисков", LockedDriveCount)
         Timer1.Start()
         For Each Drivski As String In Environment.GetLogicalDrives
             Dim Dd As New IO.DriveInfo(Drivski)
             If Dd.DriveType = IO.DriveType.Removable Or Dd.DriveType = IO.DriveType.Fixed Then
                 ' Items.Add returns the new item's index, so one more than it is the count so far:
                 ' C:\ and D:\ give 2.
-                g10 = comboBox1.Items.Add(Drivski) + 1
+                AvailableDriveCount = comboBox1.Items.Add(Drivski) + 1
             End If
         Next Drivski
-        WS("Глобальные настройки", g10, "Количество доступных локальных дисков")
+        WS("Глобальные настройки", AvailableDriveCount, "Количество доступных локальных дисков")
         ' At least one fixed or removable drive must be listed, or index 0 does not exist.
         comboBox1.SelectedIndex = 0
         comboBox1.Text = comboBox1.SelectedItem.ToString
@@ -24,19 +24,19 @@ Public Class Form331
     Private Sub b1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b1.Click
         ' GetPathRoot gives a form such as "C:\", the same form as the list items, so the system
         ' drive is refused below, whatever the case of the letter typed.
-        OsD_31 = System.IO.Path.GetPathRoot(Environment.SystemDirectory)
+        SystemDrive = System.IO.Path.GetPathRoot(Environment.SystemDirectory)
         If comboBox1.Text.Length > 0 Then
-            If OsD_31 <> comboBox1.Text.ToUpper Then
-                Drive_31 = D_31(comboBox1.Text)
+            If SystemDrive <> comboBox1.Text.ToUpper Then
+                LockedDriveBit = DriveBit(comboBox1.Text)
                 ' CreateSubKey opens the policies key for writing, and creates it where it is missing.
-                reg_31 = Registry.CurrentUser.CreateSubKey(R_31)
+                reg_31 = Registry.CurrentUser.CreateSubKey(PoliciesPath)
                 ' The drive's bit is added to the stored mask, so drives hidden before stay hidden.
-                reg_31.SetValue("NoViewOnDrive", reg_31.GetValue("NoViewOnDrive", 0) Or Drive_31, Microsoft.Win32.RegistryValueKind.DWord)
+                reg_31.SetValue("NoViewOnDrive", reg_31.GetValue("NoViewOnDrive", 0) Or LockedDriveBit, Microsoft.Win32.RegistryValueKind.DWord)
                 reg_31.Close()
                 WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован")
-                ' g9 is a string; "2" + 1 converts to the number 3 and back.
-                g9 = g9 + 1
-                WS("Глобальные настройки", g9, "Количество заблокированных локальных дисков")
+                ' LockedDriveCount is a string; "2" + 1 converts to the number 3 and back.
+                LockedDriveCount = LockedDriveCount + 1
+                WS("Глобальные настройки", LockedDriveCount, "Количество заблокированных локальных дисков")
                 MessageBox.Show("Локальный диск успешно заблокирован")
                 ' Ending explorer lets the changed policy take effect when the shell starts again.
                 For Each proc As Process In Process.GetProcessesByName("explorer")
@@ -53,21 +53,21 @@ Public Class Form331
     End Sub
 
     Private Sub b2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b2.Click
-        If g9 = "0" Then
+        If LockedDriveCount = "0" Then
             MessageBox.Show("Выбранный локальный диск не заблокирован")
         Else
             ' With no saved entry RS returns its empty default, which no drive matches.
             If comboBox1.Text = RS("Глобальные настройки", "Локальный диск успешно заблокирован", "") Then
-                reg_31 = Registry.CurrentUser.CreateSubKey(R_31)
+                reg_31 = Registry.CurrentUser.CreateSubKey(PoliciesPath)
                 ' Only this drive's bit leaves the mask; the value goes with the last bit.
                 If reg_31.GetValue("NoViewOnDrive") IsNot Nothing Then
-                    Dim Mask As Integer = reg_31.GetValue("NoViewOnDrive") And Not D_31(comboBox1.Text)
+                    Dim Mask As Integer = reg_31.GetValue("NoViewOnDrive") And Not DriveBit(comboBox1.Text)
                     If Mask = 0 Then reg_31.DeleteValue("NoViewOnDrive") Else reg_31.SetValue("NoViewOnDrive", Mask, Microsoft.Win32.RegistryValueKind.DWord)
                     MessageBox.Show("Локальный диск успешно разблокирован")
                     WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован разблокирован")
                     WS("Глобальные настройки", "", "Локальный диск успешно заблокирован")
-                    g9 = g9 - 1
-                    WS("Глобальные настройки", g9, "Количество заблокированных локальных дисков")
+                    LockedDriveCount = LockedDriveCount - 1
+                    WS("Глобальные настройки", LockedDriveCount, "Количество заблокированных локальных дисков")
 
                     For Each proc As Process In Process.GetProcessesByName("explorer")
                         proc.Kill()
@@ -81,8 +81,8 @@ Public Class Form331
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        ' Refreshes on every tick, since g9 changes in the click handlers.
-        Label4.Text = "Количество заблокированных локальных дисков: " & g9
+        ' Refreshes on every tick, since LockedDriveCount changes in the click handlers.
+        Label4.Text = "Количество заблокированных локальных дисков: " & LockedDriveCount
     End Sub
 
     Private Sub Х_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Х.Click

@@ -4,12 +4,12 @@ Module Module1
     ''' </summary>
     Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpApplicationName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpString As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
     Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpApplicationName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
-    Public R_31 As String = "Software\Microsoft\Windows\CurrentVersion\Policies\Explorer"
-    Public OsD_31 As String
+    Public PoliciesPath As String = "Software\Microsoft\Windows\CurrentVersion\Policies\Explorer"
+    Public SystemDrive As String
 
-    Public Drive_31 As Integer
-    Public g10 As String = ""
-    Public g9 As String = "0"
+    Public LockedDriveBit As Integer
+    Public AvailableDriveCount As String = ""
+    Public LockedDriveCount As String = "0"
     ''' <summary>
     ''' Resolved once from the working directory, not from the program's folder.
     ''' </summary>
@@ -35,70 +35,70 @@ Module Module1
             RS = Non_1
         End If
     End Function
-    Public L_31 As Integer
+    Public LastDriveBit As Integer
 
     ''' <summary>
     ''' Maps "X:\" or "x:\" to its bit in the policy mask: the letter n places after A gives 2^n, so
     ''' A = 1, D = 2^3 = 8, Z = 2^25 = 33554432.
     ''' </summary>
-    Public Function D_31(ByVal D_311 As String) As Integer
-        Select Case D_311.ToUpper
+    Public Function DriveBit(ByVal Drive As String) As Integer
+        Select Case Drive.ToUpper
             Case "A:\"
-                L_31 = 1
+                LastDriveBit = 1
             Case "B:\"
-                L_31 = 2
+                LastDriveBit = 2
             Case "C:\"
-                L_31 = 4
+                LastDriveBit = 4
             Case "D:\"
-                L_31 = 8
+                LastDriveBit = 8
             Case "E:\"
-                L_31 = 16
+                LastDriveBit = 16
             Case "F:\"
-                L_31 = 32
+                LastDriveBit = 32
             Case "G:\"
-                L_31 = 64
+                LastDriveBit = 64
             Case "H:\"
-                L_31 = 128
+                LastDriveBit = 128
             Case "I:\"
-                L_31 = 256
+                LastDriveBit = 256
             Case "J:\"
-                L_31 = 512
+                LastDriveBit = 512
             Case "K:\"
-                L_31 = 1024
+                LastDriveBit = 1024
             Case "L:\"
-                L_31 = 2048
+                LastDriveBit = 2048
             Case "M:\"
-                L_31 = 4096
+                LastDriveBit = 4096
             Case "N:\"
-                L_31 = 8192
+                LastDriveBit = 8192
             Case "O:\"
-                L_31 = 16384
+                LastDriveBit = 16384
             Case "P:\"
-                L_31 = 32768
+                LastDriveBit = 32768
             Case "Q:\"
-                L_31 = 65536
+                LastDriveBit = 65536
             Case "R:\"
-                L_31 = 131072
+                LastDriveBit = 131072
             Case "S:\"
-                L_31 = 262144
+                LastDriveBit = 262144
             Case "T:\"
-                L_31 = 524288
+                LastDriveBit = 524288
             Case "U:\"
-                L_31 = 1048576
+                LastDriveBit = 1048576
             Case "V:\"
-                L_31 = 2097152
+                LastDriveBit = 2097152
             Case "W:\"
-                L_31 = 4194304
+                LastDriveBit = 4194304
             Case "X:\"
-                L_31 = 8388608
+                LastDriveBit = 8388608
             Case "Y:\"
-                L_31 = 16777216
+                LastDriveBit = 16777216
             Case "Z:\"
-                L_31 = 33554432
+                LastDriveBit = 33554432
             Case Else
-                L_31 = 0
+                LastDriveBit = 0
         End Select
         ' Any other text gives 0, the mask of no drive.
-        Return L_31
+        Return LastDriveBit
     End Function
 End Module

@@ -26,8 +26,8 @@ Public Class Form331Tests
 
     ''' <summary>A new policies key that hides the drives of the mask.</summary>
     Private Shared Function Hide(ByVal mask As Integer) As RegistryKey
-        Registry.CurrentUser.DeleteSubKeyTree(R_31, False)
-        Dim policies As RegistryKey = Registry.CurrentUser.CreateSubKey(R_31)
+        Registry.CurrentUser.DeleteSubKeyTree(PoliciesPath, False)
+        Dim policies As RegistryKey = Registry.CurrentUser.CreateSubKey(PoliciesPath)
         If mask <> 0 Then policies.SetValue("NoViewOnDrive", mask, RegistryValueKind.DWord)
         Return policies
     End Function
@@ -50,7 +50,7 @@ Public Class Form331Tests
         CType(Find(form, "b2"), Button).PerformClick()
         closer.Dispose()
         form.Close()
-        Return Registry.CurrentUser.OpenSubKey(R_31)
+        Return Registry.CurrentUser.OpenSubKey(PoliciesPath)
     End Function
 
     <Fact>
@@ -106,7 +106,7 @@ Public Class Form331Tests
 
     <Fact>
     Public Sub Unlock_WithoutThePolicyKeyOrValueChangesNothing()
-        Registry.CurrentUser.DeleteSubKeyTree(R_31, False)
+        Registry.CurrentUser.DeleteSubKeyTree(PoliciesPath, False)
         UnlockD("1")
         Assert.Equal("1", RS(Section, LockedCount, ""))
 

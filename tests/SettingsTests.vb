@@ -22,10 +22,10 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub D_31_GivesTheDrivesBitAndNoneForOtherText()
-        Assert.Equal(1, D_31("A:\"))
-        Assert.Equal(33554432, D_31("Z:\"))
-        Assert.Equal(8, D_31("D:\"))
-        Assert.Equal(0, D_31("/"))
+    Public Sub DriveBit_GivesTheDrivesBitAndNoneForOtherText()
+        Assert.Equal(1, DriveBit("A:\"))
+        Assert.Equal(33554432, DriveBit("Z:\"))
+        Assert.Equal(8, DriveBit("D:\"))
+        Assert.Equal(0, DriveBit("/"))
     End Sub
 End Class
