@@ -1,21 +1,21 @@
 Imports Microsoft.Win32
 Public Class Form331
-    Dim reg_31 As RegistryKey
+    Dim PoliciesKey As RegistryKey
     ''' <summary>
     ''' Restores the hidden-drive count from the settings file; LockedDriveCount stays "0" when the
     ''' file is absent.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form331_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LockedDriveCount = RS("Глобальные настройки", "Количество заблокированных локальных дисков", LockedDriveCount)
         Timer1.Start()
-        For Each Drivski As String In Environment.GetLogicalDrives
-            Dim Dd As New IO.DriveInfo(Drivski)
-            If Dd.DriveType = IO.DriveType.Removable Or Dd.DriveType = IO.DriveType.Fixed Then
+        For Each DriveName As String In Environment.GetLogicalDrives
+            Dim Drive As New IO.DriveInfo(DriveName)
+            If Drive.DriveType = IO.DriveType.Removable Or Drive.DriveType = IO.DriveType.Fixed Then
                 ' Items.Add returns the new item's index, so one more than it is the count so far:
                 ' C:\ and D:\ give 2.
-                AvailableDriveCount = comboBox1.Items.Add(Drivski) + 1
+                AvailableDriveCount = comboBox1.Items.Add(DriveName) + 1
             End If
-        Next Drivski
+        Next DriveName
         WS("Глобальные настройки", AvailableDriveCount, "Количество доступных локальных дисков")
         ' At least one fixed or removable drive must be listed, or index 0 does not exist.
         comboBox1.SelectedIndex = 0
@@ -29,10 +29,10 @@ Public Class Form331
             If SystemDrive <> comboBox1.Text.ToUpper Then
                 LockedDriveBit = DriveBit(comboBox1.Text)
                 ' CreateSubKey opens the policies key for writing, and creates it where it is missing.
-                reg_31 = Registry.CurrentUser.CreateSubKey(PoliciesPath)
+                PoliciesKey = Registry.CurrentUser.CreateSubKey(PoliciesPath)
                 ' The drive's bit is added to the stored mask, so drives hidden before stay hidden.
-                reg_31.SetValue("NoViewOnDrive", reg_31.GetValue("NoViewOnDrive", 0) Or LockedDriveBit, Microsoft.Win32.RegistryValueKind.DWord)
-                reg_31.Close()
+                PoliciesKey.SetValue("NoViewOnDrive", PoliciesKey.GetValue("NoViewOnDrive", 0) Or LockedDriveBit, Microsoft.Win32.RegistryValueKind.DWord)
+                PoliciesKey.Close()
                 WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован")
                 ' LockedDriveCount is a string; "2" + 1 converts to the number 3 and back.
                 LockedDriveCount = LockedDriveCount + 1
@@ -58,11 +58,11 @@ Public Class Form331
         Else
             ' With no saved entry RS returns its empty default, which no drive matches.
             If comboBox1.Text = RS("Глобальные настройки", "Локальный диск успешно заблокирован", "") Then
-                reg_31 = Registry.CurrentUser.CreateSubKey(PoliciesPath)
+                PoliciesKey = Registry.CurrentUser.CreateSubKey(PoliciesPath)
                 ' Only this drive's bit leaves the mask; the value goes with the last bit.
-                If reg_31.GetValue("NoViewOnDrive") IsNot Nothing Then
-                    Dim Mask As Integer = reg_31.GetValue("NoViewOnDrive") And Not DriveBit(comboBox1.Text)
-                    If Mask = 0 Then reg_31.DeleteValue("NoViewOnDrive") Else reg_31.SetValue("NoViewOnDrive", Mask, Microsoft.Win32.RegistryValueKind.DWord)
+                If PoliciesKey.GetValue("NoViewOnDrive") IsNot Nothing Then
+                    Dim Mask As Integer = PoliciesKey.GetValue("NoViewOnDrive") And Not DriveBit(comboBox1.Text)
+                    If Mask = 0 Then PoliciesKey.DeleteValue("NoViewOnDrive") Else PoliciesKey.SetValue("NoViewOnDrive", Mask, Microsoft.Win32.RegistryValueKind.DWord)
                     MessageBox.Show("Локальный диск успешно разблокирован")
                     WS("Глобальные настройки", comboBox1.Text, "Локальный диск успешно заблокирован разблокирован")
                     WS("Глобальные настройки", "", "Локальный диск успешно заблокирован")
@@ -73,7 +73,7 @@ Public Class Form331
                         proc.Kill()
                     Next
                 End If
-                reg_31.Close()
+                PoliciesKey.Close()
             Else
                 MessageBox.Show("Выбранный локальный диск не заблокирован")
             End If

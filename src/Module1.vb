@@ -21,18 +21,18 @@ Module Module1
         WritePrivateProfileString(Section, Param, Obj, FileN)
     End Sub
 
-    Public Function RS(ByVal Section As String, ByVal Param As String, ByVal Non As String) As String
-        Dim Non_1 As String
+    Public Function RS(ByVal Section As String, ByVal Param As String, ByVal DefaultValue As String) As String
+        Dim Buffer As String
         If System.IO.File.Exists(FileN) = False Then
-            Return Non
+            Return DefaultValue
         Else
             ' A 255-character buffer; longer values come back truncated.
-            Non_1 = StrDup(255, vbNullChar)
+            Buffer = StrDup(255, vbNullChar)
             Dim Lg As Integer
-            Lg = GetPrivateProfileString(Section, Param, Non, Non_1, 255, FileN)
+            Lg = GetPrivateProfileString(Section, Param, DefaultValue, Buffer, 255, FileN)
             ' Lg is the count of characters copied, so the trailing nulls are dropped.
-            If Lg <> 0 Then Non_1 = Left(Non_1, Lg)
-            RS = Non_1
+            If Lg <> 0 Then Buffer = Left(Buffer, Lg)
+            RS = Buffer
         End If
     End Function
     Public LastDriveBit As Integer
