@@ -17,11 +17,11 @@ Module Module1
     ''' <summary>
     ''' The value comes second and the key third, the reverse of the API order.
     ''' </summary>
-    Public Sub WS(ByVal Section As String, ByVal Obj As String, ByVal Param As String)
-        WritePrivateProfileString(Section, Param, Obj, FileN)
+    Public Sub WS(ByVal Section As String, ByVal Value As String, ByVal Key As String)
+        WritePrivateProfileString(Section, Key, Value, FileN)
     End Sub
 
-    Public Function RS(ByVal Section As String, ByVal Param As String, ByVal DefaultValue As String) As String
+    Public Function RS(ByVal Section As String, ByVal Key As String, ByVal DefaultValue As String) As String
         Dim Buffer As String
         If System.IO.File.Exists(FileN) = False Then
             Return DefaultValue
@@ -29,7 +29,7 @@ Module Module1
             ' A 255-character buffer; longer values come back truncated.
             Buffer = StrDup(255, vbNullChar)
             Dim Lg As Integer
-            Lg = GetPrivateProfileString(Section, Param, DefaultValue, Buffer, 255, FileN)
+            Lg = GetPrivateProfileString(Section, Key, DefaultValue, Buffer, 255, FileN)
             ' Lg is the count of characters copied, so the trailing nulls are dropped.
             If Lg <> 0 Then Buffer = Left(Buffer, Lg)
             RS = Buffer
